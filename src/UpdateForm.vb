@@ -31,6 +31,7 @@ Public Class UpdateForm
 
 	Private Sub UpdateForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 		Try
+			reShape(Me, 20)
 			SoftwareType = Microsoft.VisualBasic.Command()
 			If WebSiteActiveStatus() = True Then
 				GitHubMsg = " from Solvotor.example "
