@@ -16,7 +16,7 @@ Module Common_Module
         CMDPro.FileName = exestr
         CMDPro.Arguments = args
         CMDPro.WindowStyle = ProcessWindowStyle.Hidden
-        CMDPro.WorkingDirectory = WorkingDirectory + "\"
+        CMDPro.WorkingDirectory = WorkingDirectory + IO.Path.DirectorySeparatorChar
         Dim CMDC As New Process()
         CMDC.StartInfo = CMDPro
         ' Returns without waiting, so extraction may still be running after UnRar returns.

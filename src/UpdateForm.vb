@@ -105,7 +105,7 @@ Public Class UpdateForm
 			lbl_Msg.Text = "Downloading " & GitHubMsg & e.ProgressPercentage.ToString & "%"
 			If Me.ProgressBar1.Value = 100 Then
 				Dim Path As String = Application.StartupPath
-				Dim RarFilePath As String = Trim(Path) & "\Billing.rar"
+				Dim RarFilePath As String = IO.Path.Combine(Trim(Path), "Billing.rar")
 				lbl_Msg.Text = "Download Successfully" & GitHubMsg
 				downloader.Dispose()
 				Dim Newfilename = Format(Now, "dd-MM-yyyy_hh_mm_tt")
