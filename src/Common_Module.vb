@@ -2,15 +2,16 @@ Imports System.Net.Sockets
 
 Module Common_Module
     Public Sub UnRar(ByVal WorkingDirectory As String, ByVal filepath As String)
-        ' Nothing when WinRAR is not registered, which makes the next call throw.
+        ' Nothing when WinRAR is not registered.
         Dim Rarcmd = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("WinRAR\Shell\Open\Command")
+        If Rarcmd Is Nothing Then Throw New Exception("WinRAR is not installed")
         Dim ExePath = Rarcmd.GetValue("")
         Dim exestr = ExePath.ToString
         ' Drops the first character and the last six of the registry command; a value shorter than
         ' seven characters throws.
         exestr = exestr.Substring(1, exestr.Length - 7)
         Rarcmd.Close()
-        Dim args As String = " X  " + filepath + "  " + WorkingDirectory
+        Dim args As String = " X  """ + filepath + """  """ + WorkingDirectory + """"
         Dim CMDPro As New ProcessStartInfo
         CMDPro.UseShellExecute = False
         CMDPro.FileName = exestr

@@ -83,7 +83,7 @@ Public Class UpdateForm
 			Exit Sub
 		End If
 		Try
-			Dim local As String = "Billing.rar"
+			Dim local As String = IO.Path.Combine(Application.StartupPath, "Billing.rar")
 			lbl_Msg.Cursor = Cursors.Default
 			lbl_Msg.Text = "Initializing" & GitHubMsg
 			Me.ProgressBar1.Visible = True
@@ -96,14 +96,17 @@ Public Class UpdateForm
 		End Try
 	End Sub
 
-	Private Sub downloader_DownloadProgressChanged(sender As Object, e As Net.DownloadProgressChangedEventArgs) Handles downloader.DownloadProgressChanged
+	Private Sub downloader_DownloadProgressChanged(sender As Object, e As Object) Handles downloader.DownloadProgressChanged, downloader.DownloadFileCompleted
 		Try
 			If InStr(Trim(UCase(lbl_Msg.Text)), "SUCCESSFULLY") > 0 Or InStr(Trim(UCase(btn_Update.Text)), "STOP") > 0 Then
 				Exit Sub
 			End If
-			Me.ProgressBar1.Value = e.ProgressPercentage
-			lbl_Msg.Text = "Downloading " & GitHubMsg & e.ProgressPercentage.ToString & "%"
-			If Me.ProgressBar1.Value = 100 Then
+			If TypeOf e Is Net.DownloadProgressChangedEventArgs Then
+				Me.ProgressBar1.Value = e.ProgressPercentage
+				lbl_Msg.Text = "Downloading " & GitHubMsg & e.ProgressPercentage.ToString & "%"
+			ElseIf e.Error IsNot Nothing Then
+				lbl_Msg.Text = e.Error.Message
+			Else
 				Dim Path As String = Application.StartupPath
 				Dim RarFilePath As String = IO.Path.Combine(Trim(Path), "Billing.rar")
 				lbl_Msg.Text = "Download Successfully" & GitHubMsg
@@ -122,6 +125,7 @@ Public Class UpdateForm
 
 
 		Catch ex As Exception
+			lbl_Msg.Text = ex.Message
 		End Try
 	End Sub
 

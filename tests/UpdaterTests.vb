@@ -4,7 +4,8 @@ Public Class UpdaterTests
     Private ReadOnly Output As String = AppDomain.CurrentDomain.BaseDirectory
 
     Private Function NewAppFolder() As String
-        Dim folder = Path.Combine(Path.GetTempPath(), "uPdATER-" & Guid.NewGuid().ToString("N"))
+        ' A space in the name, as in "Program Files".
+        Dim folder = Path.Combine(Path.GetTempPath(), "uPdATER " & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         For Each file In Directory.GetFiles(Output)
             If Path.GetFileName(file).StartsWith("uPdATER.exe") OrElse Path.GetFileName(file).StartsWith("System.") Then
@@ -14,9 +15,10 @@ Public Class UpdaterTests
         Return folder
     End Function
 
-    Private Function Run(fileName As String, arguments As String, folder As String) As Process
+    Private Function Run(fileName As String, arguments As String, folder As String, Optional registryPath As String = Nothing) As Process
         Dim info As New ProcessStartInfo(fileName, arguments) With {.UseShellExecute = False, .WorkingDirectory = folder}
         info.EnvironmentVariables("MONO_IOMAP") = "all"
+        If registryPath IsNot Nothing Then info.EnvironmentVariables("MONO_REGISTRY_PATH") = registryPath
         Return Process.Start(info)
     End Function
 
@@ -28,11 +30,11 @@ Public Class UpdaterTests
         End While
     End Sub
 
-    ' Waits for the updater's window and returns its id.
-    Private Function UpdaterWindow(updater As Process) As String
+    ' Waits for the updater's window, or one of its controls showing the given text, and returns its id.
+    Private Function UpdaterWindow(updater As Process, Optional name As String = "^uPdATER$") As String
         Dim window = ""
         WaitFor(Function()
-                    Dim search = Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --pid " & updater.Id & " --name ^uPdATER$") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim search = Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --pid " & updater.Id & " --name """ & name & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                     window = search.StandardOutput.ReadToEnd().Trim()
                     search.WaitForExit()
                     Return window <> ""
@@ -84,6 +86,46 @@ Public Class UpdaterTests
             Assert.Equal("<Report>Pharmacy</Report>" & vbLf, IO.File.ReadAllText(Path.Combine(folder, "Invoice.rdlc")))
         Finally
             website.Kill()
+            website.WaitForExit()
+            updater.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UpdateExtractsAnArchiveSentWithoutItsLength()
+        Dim folder = NewAppFolder()
+        Dim website As New Net.HttpListener
+        website.Prefixes.Add("http://*:80/")
+        website.Start()
+        Dim updater = Run("mono", "uPdATER.exe Restaurant", folder)
+        Try
+            PressKeys(updater, "Return")
+            Dim context = website.GetContext()
+            Dim data = IO.File.ReadAllBytes(Path.Combine(Output, "Archives", "Restaurant.rar"))
+            context.Response.SendChunked = True
+            context.Response.OutputStream.Write(data, 0, data.Length)
+            context.Response.Close()
+            WaitFor(Function() IO.File.Exists(Path.Combine(folder, "Invoice.rdlc")))
+            Threading.Thread.Sleep(500)
+            Assert.Equal("<Report>Restaurant</Report>" & vbLf, IO.File.ReadAllText(Path.Combine(folder, "Invoice.rdlc")))
+        Finally
+            website.Close()
+            updater.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UpdateSaysSoWhenWinRARIsMissing()
+        Dim folder = NewAppFolder()
+        Dim website = Run("mono", "Website.exe """ & Path.Combine(Output, "Archives") & """", Output)
+        ' An empty registry of its own for the updater: WinRAR is not registered there.
+        Dim updater = Run("mono", "uPdATER.exe Billing", folder, folder)
+        Try
+            PressKeys(updater, "Return")
+            Assert.NotEqual("", UpdaterWindow(updater, "^WinRAR is not installed$"))
+        Finally
+            website.Kill()
+            website.WaitForExit()
             updater.Kill()
         End Try
     End Sub
