@@ -5,8 +5,7 @@ Module Common_Module
         ' Nothing when WinRAR is not registered.
         Dim Rarcmd = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("WinRAR\Shell\Open\Command")
         If Rarcmd Is Nothing Then Throw New Exception("WinRAR is not installed")
-        Dim ExePath = Rarcmd.GetValue("")
-        Dim exestr = ExePath.ToString
+        Dim exestr = Rarcmd.GetValue("").ToString
         ' Drops the first character and the last six of the registry command; a value shorter than
         ' seven characters throws.
         exestr = exestr.Substring(1, exestr.Length - 7)

@@ -157,16 +157,14 @@ Public Class UpdateForm
 	End Sub
 
 	Private Sub MoveReportsFilesToReportsFolder()
-		Dim MyAssembly = Application.StartupPath
-		For Each File In System.IO.Directory.GetFiles(MyAssembly)
+		For Each File In System.IO.Directory.GetFiles(Application.StartupPath)
 			If InStr(File.ToLower, ".rdlc") > 0 Then
 				Dim strFileName As String = System.IO.Path.GetFileName(File)
-				Dim MyNewFile = Application.StartupPath & "/" & strFileName
 				Dim strPathName As String = System.IO.Path.Combine(Application.StartupPath & "/" & "Reports/", strFileName)
 				If IO.File.Exists(strPathName) Then
 					IO.File.Delete(strPathName)
 				End If
-				System.IO.File.Move(MyNewFile, strPathName)
+				System.IO.File.Move(File, strPathName)
 			End If
 		Next
 	End Sub
