@@ -111,10 +111,10 @@ Public Class UpdateForm
 				Dim RarFilePath As String = IO.Path.Combine(Trim(Path), "Billing.rar")
 				lbl_Msg.Text = "Download Successfully" & GitHubMsg
 				downloader.Dispose()
-				Dim Newfilename = Format(Now, "dd-MM-yyyy_hh_mm_tt")
+				Dim TimeStamp = Format(Now, "dd-MM-yyyy_hh_mm_tt")
 				lbl_Msg.Text = "Installing....." & SoftwareType & GitHubMsg
 				If My.Computer.FileSystem.FileExists(Path & "\Billing.exe") = True Then
-					My.Computer.FileSystem.RenameFile(Path & "\Billing.exe", "Billing-" & Newfilename & ".exe")
+					My.Computer.FileSystem.RenameFile(Path & "\Billing.exe", "Billing-" & TimeStamp & ".exe")
 					lbl_Msg.Text = "Renamed"
 				End If
 
@@ -136,16 +136,16 @@ Public Class UpdateForm
 
 	Private Sub UpdateForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
 		Try
-			Dim text As String = Format(Now, "dd-MM-yyyy_hh_mm_tt")
+			Dim TimeStamp As String = Format(Now, "dd-MM-yyyy_hh_mm_tt")
 			If My.Computer.FileSystem.FileExists(Application.StartupPath & "\Billing.rar") = True Then
-				My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Billing.rar", "Billing-" & text & ".rar")
+				My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Billing.rar", "Billing-" & TimeStamp & ".rar")
 			ElseIf My.Computer.FileSystem.FileExists(Application.StartupPath & "\Pharmacy.rar") = True Then
-				My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Pharmacy.rar", "Pharmacy-" & text & ".rar")
+				My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Pharmacy.rar", "Pharmacy-" & TimeStamp & ".rar")
 			ElseIf My.Computer.FileSystem.FileExists(Application.StartupPath & "\Restaurant.rar") = True Then
-				My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Restaurant.rar", "Restaurant-" & text & ".rar")
+				My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Restaurant.rar", "Restaurant-" & TimeStamp & ".rar")
 			End If
 			If My.Computer.FileSystem.FileExists(Application.StartupPath & "\Updater.rar") = True Then
-				My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Updater.rar", "Updater-" & text & ".rar")
+				My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Updater.rar", "Updater-" & TimeStamp & ".rar")
 			End If
 			MoveReportsFilesToReportsFolder()
 			If My.Computer.FileSystem.FileExists(Application.StartupPath & "\Billing.exe") = True Then
