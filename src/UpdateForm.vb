@@ -160,7 +160,7 @@ Public Class UpdateForm
 		For Each File In System.IO.Directory.GetFiles(Application.StartupPath)
 			If InStr(File.ToLower, ".rdlc") > 0 Then
 				Dim strFileName As String = System.IO.Path.GetFileName(File)
-				Dim strPathName As String = System.IO.Path.Combine(Application.StartupPath & "/" & "Reports/", strFileName)
+				Dim strPathName As String = System.IO.Path.Combine(Application.StartupPath & "/Reports/", strFileName)
 				If IO.File.Exists(strPathName) Then
 					IO.File.Delete(strPathName)
 				End If
