@@ -2,7 +2,7 @@ Public Class UpdateForm
 	Public Shared SoftwareType As String = "Billing"
 	Public WithEvents downloader As Net.WebClient
     Public remoteUri As String
-	Public GitHubMsg As String = ""
+	Public SourceMsg As String = ""
 
 	Public Function HaveInternetConnection() As Boolean
 		Try
@@ -34,7 +34,7 @@ Public Class UpdateForm
 			reShape(Me, 20)
 			SoftwareType = Microsoft.VisualBasic.Command()
 			If WebSiteActiveStatus() = True Then
-				GitHubMsg = " from Solvotor.example "
+				SourceMsg = " from Solvotor.example "
 				btn_SiteLink.Text = "www.solvotor.example/download"
 				If Trim(UCase(SoftwareType)) = "RESTAURANT" Then
 					remoteUri = "http://www.solvotor.example/download/file?name=Restaurant.rar"
@@ -46,7 +46,7 @@ Public Class UpdateForm
 
 			ElseIf GitHubActiveStatus() = True Then
 				btn_SiteLink.Text = "www.github.com/Solvotor"
-				GitHubMsg = " from GitHub.com "
+				SourceMsg = " from GitHub.com "
 				If Trim(UCase(SoftwareType)) = "RESTAURANT" Then
 					remoteUri = "https://raw.githubusercontent.com/SolvoTor/LatestFile/main/Restaurant.rar"
 				ElseIf Trim(UCase(SoftwareType)) = "PHARMACY" Then
@@ -56,7 +56,7 @@ Public Class UpdateForm
 				End If
 
 			Else
-				GitHubMsg = " from Solvotor.example "
+				SourceMsg = " from Solvotor.example "
 				btn_SiteLink.Text = "www.solvotor.example/download"
 				If Trim(UCase(SoftwareType)) = "RESTAURANT" Then
 					remoteUri = "http://www.solvotor.example/download/file?name=Restaurant.rar"
@@ -85,7 +85,7 @@ Public Class UpdateForm
 		Try
 			Dim local As String = IO.Path.Combine(Application.StartupPath, "Billing.rar")
 			lbl_Msg.Cursor = Cursors.Default
-			lbl_Msg.Text = "Initializing" & GitHubMsg
+			lbl_Msg.Text = "Initializing" & SourceMsg
 			Me.ProgressBar1.Visible = True
 
 			System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12 Or Net.SecurityProtocolType.Ssl3
@@ -103,23 +103,23 @@ Public Class UpdateForm
 			End If
 			If TypeOf e Is Net.DownloadProgressChangedEventArgs Then
 				Me.ProgressBar1.Value = e.ProgressPercentage
-				lbl_Msg.Text = "Downloading " & GitHubMsg & e.ProgressPercentage.ToString & "%"
+				lbl_Msg.Text = "Downloading " & SourceMsg & e.ProgressPercentage.ToString & "%"
 			ElseIf e.Error IsNot Nothing Then
 				lbl_Msg.Text = e.Error.Message
 			Else
 				Dim Path As String = Application.StartupPath
 				Dim RarFilePath As String = IO.Path.Combine(Trim(Path), "Billing.rar")
-				lbl_Msg.Text = "Download Successfully" & GitHubMsg
+				lbl_Msg.Text = "Download Successfully" & SourceMsg
 				downloader.Dispose()
 				Dim TimeStamp = Format(Now, "dd-MM-yyyy_hh_mm_tt")
-				lbl_Msg.Text = "Installing....." & SoftwareType & GitHubMsg
+				lbl_Msg.Text = "Installing....." & SoftwareType & SourceMsg
 				If My.Computer.FileSystem.FileExists(Path & "\Billing.exe") = True Then
 					My.Computer.FileSystem.RenameFile(Path & "\Billing.exe", "Billing-" & TimeStamp & ".exe")
 					lbl_Msg.Text = "Renamed"
 				End If
 
 				UnRar(Path, RarFilePath)
-				lbl_Msg.Text = "Updated Successfully" & GitHubMsg
+				lbl_Msg.Text = "Updated Successfully" & SourceMsg
 
 			End If
 
